@@ -2,8 +2,8 @@ Imports DocuPro.LegalUtil
 
 Public Class LegalTextCleaner
     ''' <summary>
-    ''' Builds one cleaned legal row. docnumber is used only to prefix log lines, so the DocNumber
-    ''' field must come before the other fields for those lines to carry it.
+    ''' Builds one cleaned legal row. docnumber is stored in the row and prefixes log lines, so the
+    ''' DocNumber field must come before the other fields for those lines to carry it.
     ''' </summary>
     Public Shared Function Clean(dirtyFields As List(Of DirtyFieldData)) As CleanedUpLegal
         Dim cleaned As New CleanedUpLegal
@@ -20,6 +20,7 @@ Public Class LegalTextCleaner
             Select Case f.FieldName
                 Case "DocNumber"
                     docnumber = f.SingleValue
+                    cleaned.DocNumber = docnumber
                 Case "Subdivision"
                     Dim subName As String = f.SingleValue
                     cleaned.SubdivisionName = subName
