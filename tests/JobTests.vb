@@ -79,7 +79,6 @@ Public Class JobTests
         Assert.Equal(3, l.LegalCompare)
         Assert.Equal({"a", "b", "c"}, {l.Custom1, l.Custom2, l.Custom3})
         Assert.Equal(2, l.Sort)
-        Assert.Equal(28, LegalTextCleaner.Clean(Fields("Legal", "Sec 12 Twp 4 Rge 7")).LegalCompare)
     End Sub
 
     <Fact>

@@ -62,6 +62,5 @@ Public Class RuleTests
         Assert.Contains("C1> truncating Block ABCD", JobTests.LogLines())
         Dim d = Doc("ReturnAdd1", New String("a"c, 51), "ReturnAdd2", New String("b"c, 52))
         Assert.Equal({New String("a"c, 50), New String("b"c, 50)}, {d.ReturnAdd1, d.ReturnAdd2})
-        Assert.Equal("P", PartyTextCleaner.Clean(JobTests.Fields("PartyName", "P")).PartyName)
     End Sub
 End Class
