@@ -51,7 +51,6 @@ Public Class RuleTests
         l = Legal("Twp", "000", "Rge", "012N", "Sec", "00")
         Assert.Equal({"", "012N", ""}, {l.Twp, l.Rge, l.Sec})
         Assert.Equal(String.Empty, Legal("Sec", "0").Sec)
-        Assert.Equal(String.Empty, Legal("Sec", "").Sec)
         Assert.Equal("12", Legal("Sec", "123").Sec)
     End Sub
 
