@@ -31,7 +31,7 @@ Public Class DocumentTextCleaner
                     cleaned.Book = book
                     cleaned.Page = page
                 Case "DocumentDate"
-                    Dim ddate As String = f.SingleValue.ToString
+                    Dim ddate As String = f.SingleValue
                     If Not String.IsNullOrEmpty(ddate) Then
                         ' IsDate runs first so that Year never sees text that is not a date. Dates
                         ' in year 1800 or earlier are logged and left as Nothing.
@@ -46,7 +46,7 @@ Public Class DocumentTextCleaner
                         cleaned.DocDate = Nothing
                     End If
                 Case "RecordDate" ' This would be the date and time as one field. 
-                    Dim rdate As String = f.SingleValue.ToString
+                    Dim rdate As String = f.SingleValue
                     ' Unlike DocumentDate, a bad or empty value here is replaced with 1/1/1900
                     ' instead of Nothing.
                     If IsDate(rdate) AndAlso Year(rdate) > 1800 Then
@@ -64,14 +64,14 @@ Public Class DocumentTextCleaner
                 Case "ReturnAdd1"
                     Dim ra1 As String = f.SingleValue
                     ' Column limit of 50. The full value is logged before it is cut.
-                    If ra1.Length > 50 Then
+                    If Len(ra1) > 50 Then
                         frmMain.WriteLogEntry(docNumber & "> truncating Return Address 1 " & ra1)
                         ra1 = ra1.Substring(0, 50)
                     End If
                     cleaned.ReturnAdd1 = ra1
                 Case "ReturnAdd2"
                     Dim ra2 As String = f.SingleValue
-                    If ra2.Length > 50 Then
+                    If Len(ra2) > 50 Then
                         frmMain.WriteLogEntry(docNumber & "> truncating Return Address 2 " & ra2)
                         ra2 = ra2.Substring(0, 50)
                     End If

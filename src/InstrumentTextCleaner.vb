@@ -10,7 +10,7 @@ Public Class InstrumentTextCleaner
                 Case "InstrumentName"
                     Dim instName As String = f.SingleValue
                     ' Column limit of 50 characters.
-                    If instName.Length > 50 Then
+                    If Len(instName) > 50 Then
                         frmMain.WriteLogEntry("Truncating Instrument name " & instName)
                         instName = instName.Substring(0, 50)
                     End If
@@ -18,7 +18,7 @@ Public Class InstrumentTextCleaner
                 Case "InstrumentCode"
                     Dim instCode As String = f.SingleValue
                     ' Column limit of 15 characters.
-                    If instCode.Length > 15 Then
+                    If Len(instCode) > 15 Then
                         frmMain.WriteLogEntry("Truncating instrument code " & instCode)
                         instCode = instCode.Substring(0, 15)
                     End If

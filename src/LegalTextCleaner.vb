@@ -26,14 +26,14 @@ Public Class LegalTextCleaner
                     cleaned.SubdivisionName = subName
                 Case "Block"
                     Dim block As String = f.SingleValue
-                    If block.Length > 3 Then
+                    If Len(block) > 3 Then
                         frmMain.WriteLogEntry(docnumber & "> truncating Block " & block)
                         block = block.Substring(0, 3)
                     End If
                     cleaned.Block = block
                 Case "Lot"
                     Dim lot As String = f.SingleValue
-                    If lot.Length > 10 Then
+                    If Len(lot) > 10 Then
                         frmMain.WriteLogEntry(docnumber & "> truncating Lot " & lot)
                         lot = lot.Substring(0, 10)
                     End If
@@ -48,7 +48,7 @@ Public Class LegalTextCleaner
                     If twp = "0" Then
                         twp = String.Empty
                     End If
-                    If twp.Length > 7 Then
+                    If Len(twp) > 7 Then
                         frmMain.WriteLogEntry(docnumber & "> truncating Twp " & twp)
                         twp = twp.Substring(0, 7)
                     End If
@@ -63,15 +63,15 @@ Public Class LegalTextCleaner
                     If rge = "0" Then
                         rge = String.Empty
                     End If
-                    If rge.Length > 7 Then
+                    If Len(rge) > 7 Then
                         frmMain.WriteLogEntry(docnumber & "> truncating Rge " & rge)
                         rge = rge.Substring(0, 7)
                     End If
                     cleaned.Rge = rge
                 Case "Sec"
-                    Dim sec As String = f.SingleValue
-                    ' Pads to two digits, so "5" becomes "05". An empty or "0" value also becomes
-                    ' "00" here, which is cleared below.
+                    Dim sec As String = f.SingleValue & String.Empty
+                    ' Pads to two digits, so "5" becomes "05". An empty, missing or "0" value also
+                    ' becomes "00" here, which is cleared below.
                     If sec <> "00" Then
                         sec = sec.PadLeft(2, "0"c)
                     Else
@@ -103,19 +103,19 @@ Public Class LegalTextCleaner
                 Case "Custom1"
                     cleaned.Custom1 = f.SingleValue
                     ' Column limit of 20 characters; the full value is logged before it is cut.
-                    If cleaned.Custom1.Length > 20 Then
+                    If Len(cleaned.Custom1) > 20 Then
                         frmMain.WriteLogEntry(cleaned.DocNumber & "> truncating Custom 1 " & cleaned.Custom1)
                         cleaned.Custom1 = cleaned.Custom1.Substring(0, 20)
                     End If
                 Case "Custom2"
                     cleaned.Custom2 = f.SingleValue
-                    If cleaned.Custom2.Length > 20 Then
+                    If Len(cleaned.Custom2) > 20 Then
                         frmMain.WriteLogEntry(cleaned.DocNumber & "> truncating Custom 2 " & cleaned.Custom2)
                         cleaned.Custom2 = cleaned.Custom2.Substring(0, 20)
                     End If
                 Case "Custom3"
                     cleaned.Custom3 = f.SingleValue
-                    If cleaned.Custom3.Length > 20 Then
+                    If Len(cleaned.Custom3) > 20 Then
                         frmMain.WriteLogEntry(cleaned.DocNumber & "> truncating Custom 3 " & cleaned.Custom3)
                         cleaned.Custom3 = cleaned.Custom3.Substring(0, 20)
                     End If

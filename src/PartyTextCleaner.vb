@@ -27,8 +27,8 @@ Public Class PartyTextCleaner
             End Select
         Next
         ' Runs after the loop so the log line has the document number whatever the field order.
-        ' Without a PartyName field, PartyName is Nothing and .Length raises an error.
-        If cleaned.PartyName.Length > 70 Then
+        ' Without a PartyName field, PartyName stays Nothing.
+        If Len(cleaned.PartyName) > 70 Then
             frmMain.WriteLogEntry(cleaned.DocNumber & "> truncating party name " & cleaned.PartyName)
             cleaned.PartyName = cleaned.PartyName.Substring(0, 70)
         End If

@@ -52,6 +52,10 @@ Public Class JobTests
         Assert.Equal("n", d.Notes)
         Assert.Equal(New Date(2020, 4, 1), d.ReturnDate)
         Assert.Equal(1, d.UserID)
+        d = DocumentTextCleaner.Clean(Fields("DocumentDate", Nothing, "RecordDate", Nothing, "ReturnAdd1", Nothing, "ReturnAdd2", Nothing))
+        Assert.Equal({Nothing, Nothing}, {d.ReturnAdd1, d.ReturnAdd2})
+        Assert.Equal(Nothing, d.DocDate)
+        Assert.Equal(New Date(1900, 1, 1), d.RecordDateTime)
     End Sub
 
     <Fact>
@@ -60,6 +64,7 @@ Public Class JobTests
         Assert.Equal(New String("N"c, 50), i.InstName)
         Assert.Equal("WARRANTY-DEED-0", i.InstCode)
         Assert.Contains("Truncating instrument code WARRANTY-DEED-0001", LogLines())
+        Assert.Null(InstrumentTextCleaner.Clean(Fields("InstrumentName", Nothing, "InstrumentCode", Nothing)).InstCode)
     End Sub
 
     <Fact>
@@ -79,6 +84,10 @@ Public Class JobTests
         Assert.Equal(3, l.LegalCompare)
         Assert.Equal({"a", "b", "c"}, {l.Custom1, l.Custom2, l.Custom3})
         Assert.Equal(2, l.Sort)
+        l = LegalTextCleaner.Clean(Fields("Block", Nothing, "Lot", Nothing, "Twp", Nothing, "Rge", Nothing, "Sec", Nothing,
+            "Custom1", Nothing, "Custom2", Nothing, "Custom3", Nothing))
+        Assert.Equal(String.Empty, l.Sec)
+        Assert.Null(l.Custom3)
     End Sub
 
     <Fact>
@@ -97,6 +106,7 @@ Public Class JobTests
         Assert.Equal(2, p.PartyType)
         Assert.Equal(3, p.SortOrder)
         Assert.Contains("P1> truncating party name " & New String("P"c, 80), LogLines())
+        Assert.Null(PartyTextCleaner.Clean(Fields("DocNumber", "P2")).PartyName)
     End Sub
 
     <Fact>
