@@ -10,11 +10,11 @@ Public Class LegalTextCleaner
         Dim notes As String = String.Empty
         Dim docnumber As String = String.Empty
         Dim legalCheck As Integer
-        Dim calleBexUtil As New Util
-        Dim calleBexProvider As New PatternProvider
+        Dim legalUtil As New Util
+        Dim patternProvider As New PatternProvider
         ' This single Pattern is reused for every Legal field, and its Bits are overwritten each
         ' time.
-        Dim calleBexRes As New Pattern
+        Dim legalPattern As New Pattern
 
         For Each f In dirtyFields
             Select Case f.FieldName
@@ -95,9 +95,9 @@ Public Class LegalTextCleaner
                     Dim matchingPattern As String = String.Empty
                     Dim legal As String = f.SingleValue
                     ' The bit value from GetLegalBits is stored in LegalCompare.
-                    legalCheck = calleBexUtil.GetLegalBits(legal)
-                    calleBexRes.Bits = calleBexUtil.GetLegalMatrix(legal)
-                    matchingPattern = calleBexProvider.GetMatchingPatternString(calleBexRes)
+                    legalCheck = legalUtil.GetLegalBits(legal)
+                    legalPattern.Bits = legalUtil.GetLegalMatrix(legal)
+                    matchingPattern = patternProvider.GetMatchingPatternString(legalPattern)
                     cleaned.Legal = legal
                     cleaned.LegalCompare = legalCheck
                 Case "Custom1"
