@@ -7,9 +7,7 @@ Public Class LegalTextCleaner
     ''' </summary>
     Public Shared Function Clean(dirtyFields As List(Of DirtyFieldData)) As CleanedUpLegal
         Dim cleaned As New CleanedUpLegal
-        Dim notes As String = String.Empty
         Dim docnumber As String = String.Empty
-        Dim legalCheck As Integer
         Dim legalUtil As New Util
         Dim patternProvider As New PatternProvider
         ' This single Pattern is reused for every Legal field, and its Bits are overwritten each
@@ -22,8 +20,7 @@ Public Class LegalTextCleaner
                     docnumber = f.SingleValue
                     cleaned.DocNumber = docnumber
                 Case "Subdivision"
-                    Dim subName As String = f.SingleValue
-                    cleaned.SubdivisionName = subName
+                    cleaned.SubdivisionName = f.SingleValue
                 Case "Block"
                     Dim block As String = f.SingleValue
                     If Len(block) > 3 Then
@@ -89,17 +86,15 @@ Public Class LegalTextCleaner
                     End If
                     cleaned.Sec = sec
                 Case "Notes"
-                    notes = f.SingleValue
-                    cleaned.Notes = notes
+                    cleaned.Notes = f.SingleValue
                 Case "Legal"
                     Dim matchingPattern As String = String.Empty
                     Dim legal As String = f.SingleValue
                     ' The bit value from GetLegalBits is stored in LegalCompare.
-                    legalCheck = legalUtil.GetLegalBits(legal)
+                    cleaned.LegalCompare = legalUtil.GetLegalBits(legal)
                     legalPattern.Bits = legalUtil.GetLegalMatrix(legal)
                     matchingPattern = patternProvider.GetMatchingPatternString(legalPattern)
                     cleaned.Legal = legal
-                    cleaned.LegalCompare = legalCheck
                 Case "Custom1"
                     cleaned.Custom1 = f.SingleValue
                     ' Column limit of 20 characters; the full value is logged before it is cut.
@@ -121,8 +116,7 @@ Public Class LegalTextCleaner
                     End If
                 Case "Sort"
                     ' CInt raises an error on empty or non-numeric text.
-                    Dim sort As Integer = CInt(f.SingleValue)
-                    cleaned.Sort = sort
+                    cleaned.Sort = CInt(f.SingleValue)
             End Select
         Next
         Return cleaned

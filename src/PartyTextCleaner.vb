@@ -4,26 +4,18 @@ Public Class PartyTextCleaner
     ''' </summary>
     Public Shared Function Clean(dirtyFields As List(Of DirtyFieldData)) As CleanedUpParty
         Dim cleaned As New CleanedUpParty
-        Dim docNumber As String
-        Dim partyName As String
-        Dim partyType As Integer
-        Dim sort As Integer
         For Each f In dirtyFields
             Select Case f.FieldName
                 Case "DocNumber"
-                    docNumber = f.SingleValue
-                    cleaned.DocNumber = docNumber
+                    cleaned.DocNumber = f.SingleValue
                 Case "PartyName"
-                    partyName = f.SingleValue
-                    cleaned.PartyName = partyName
+                    cleaned.PartyName = f.SingleValue
                 Case "PartyType"
                     ' CInt raises an error on empty or non-numeric text, and this also applies to
                     ' SortOrder.
-                    partyType = CInt(f.SingleValue)
-                    cleaned.PartyType = partyType
+                    cleaned.PartyType = CInt(f.SingleValue)
                 Case "SortOrder"
-                    sort = CInt(f.SingleValue)
-                    cleaned.SortOrder = sort
+                    cleaned.SortOrder = CInt(f.SingleValue)
             End Select
         Next
         ' Runs after the loop so the log line has the document number whatever the field order.
