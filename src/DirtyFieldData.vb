@@ -23,10 +23,10 @@ Public Class DirtyFieldData
     ''' </summary>
     Public Property SingleValue() As String
         Get
-            Return _value
+            Return _singleValue
         End Get
         Set(ByVal value As String)
-            _value = value
+            _singleValue = value
         End Set
     End Property
     Public Property Values() As List(Of String)
@@ -63,5 +63,5 @@ Public Class DirtyFieldData
     ''' Starts as an empty list, so Values is not Nothing unless a caller assigns Nothing.
     ''' </summary>
     Private _values As New List(Of String)
-    Private _value As String
+    Private _singleValue As String
 End Class
