@@ -1,9 +1,9 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' One test a job, through the cleaners and the main window as the program joins them.
+''' The start and each cleaner once, through the main window as the program joins them.
 ''' </summary>
-Public Class JobTests
+Public Class CleanerTests
 
     ''' <summary>
     ''' Builds the raw fields from name and value pairs.
